@@ -1,0 +1,84 @@
+Imports System
+Imports System.ComponentModel
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+
+<ToolboxData("<{0}:WebCustomControl1 runat=server></{0}:WebCustomControl1>"), DefaultProperty("Text")> _
+Public Class WebCustomControl1
+    Inherits WebControl
+    Implements IPostBackEventHandler
+
+    Public Event TableCellClicked(ByVal Row As Integer, ByVal Column As Integer)
+    Public Click As EventHandler
+
+    'Internal fields to store the properties' values
+    Dim m_Rows As Integer
+    Dim m_Columns As Integer
+
+    Protected Overrides Sub Render(ByVal output As HtmlTextWriter)
+        Dim intRow, intColumn, SelectedRow, SelectedColumn As Integer
+        Dim strPostbackEvent As String
+        SelectedRow = CInt(ViewState("SelectedRow"))
+        SelectedColumn = CInt(ViewState("SelectedColumn"))
+        output.AddAttribute("Border", "2")
+        output.RenderBeginTag("Table")
+        ' Rows and Columns are kept only in fields, so with zero or less nothing but an empty
+        ' table renders.
+        For intRow = 1 To m_Rows
+            output.RenderBeginTag("TR")
+            For intColumn = 1 To m_Columns
+                ' This must keep the format that RaisePostBackEvent parses.
+                strPostbackEvent = "R" & intRow.ToString & "C" & intColumn.ToString
+                output.AddAttribute("onClick", Page.GetPostBackEventReference(Me, strPostbackEvent))
+                'to paint the selected cell with green
+                If intRow = SelectedRow And intColumn = SelectedColumn Then
+                    output.AddStyleAttribute("background-color", "green")
+                End If
+                ' AddAttribute and AddStyleAttribute apply to the next begin tag, so the
+                ' onClick and green style must be added before this TD is opened.
+                output.RenderBeginTag("TD")
+                output.Write("R" & intRow.ToString & "C" & intColumn.ToString)
+                output.RenderEndTag()
+            Next
+            output.RenderEndTag()
+        Next
+        output.RenderEndTag()
+    End Sub
+
+    Public Property Rows() As Integer
+        Get
+            Return m_Rows
+        End Get
+        Set(ByVal Value As Integer)
+            m_Rows = Value
+        End Set
+    End Property
+
+    <Bindable(True)> _
+    Public Property Columns() As Integer
+        Get
+            Return m_Columns
+        End Get
+        Set(ByVal Value As Integer)
+            m_Columns = Value
+        End Set
+    End Property
+
+    Public Sub RaisePostBackEvent(ByVal eventArgument As String) Implements System.Web.UI.IPostBackEventHandler.RaisePostBackEvent
+        Dim intC, CoordinateColumn, CoordinatRow As Integer
+        intC = eventArgument.IndexOf("C")
+        CoordinateColumn = CInt(eventArgument.Substring(intC + 1))
+        ' The argument has the form "R{row}C{column}" from Render. For "R12C3", IndexOf("C")
+        ' is 3, so the row is Substring(1, 2) = "12" and the column is Substring(4) = "3".
+        CoordinatRow = CInt(eventArgument.Substring(1, intC - 1))
+        RaiseEvent TableCellClicked(CoordinatRow, CoordinateColumn)
+        ViewState("SelectedRow") = CoordinatRow
+        ViewState("SelectedColumn") = CoordinateColumn
+    End Sub
+
+    Public Sub New()
+        ' Cells are numbered from 1, so -1 means no cell is highlighted until one is clicked.
+        ViewState("SelectedRow") = -1
+        ViewState("SelectedColumn") = -1
+    End Sub
+End Class
