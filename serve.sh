@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Usage: ./serve.sh FOLDER PORT
 # Builds the project in FOLDER, then serves FOLDER as an ASP.NET application on
-# http://127.0.0.1:PORT/ (fastcgi-mono-server4 behind nginx) until it is stopped.
+# http://127.0.0.1:PORT/ (fastcgi-mono-server4 on PORT+1000 behind nginx) until it is stopped.
 set -eu
 [ $# -eq 2 ] || { echo "usage: $0 FOLDER PORT" >&2; exit 2; }
 app=$(cd "$1" && pwd)
