@@ -31,10 +31,10 @@ namespace TableWebControlCtrl
 			int selectedColumn = Convert.ToInt32(ViewState["SelectedColumn"]);
 			output.AddAttribute("Border","2");
 			output.RenderBeginTag("Table");
-			for (int rowCount=1; rowCount <=m_Rows; rowCount++)
+			for (int rowCount=1; rowCount <=Rows; rowCount++)
 			{
 				output.RenderBeginTag("TR");
-				for (int columnCount=1; columnCount <=m_Columns; columnCount++)
+				for (int columnCount=1; columnCount <=Columns; columnCount++)
 				{
 					string str = "R" + rowCount.ToString() + "C" + columnCount.ToString();
 					output.AddAttribute("onClick",Page.GetPostBackEventReference(this,str));
@@ -55,14 +55,14 @@ namespace TableWebControlCtrl
 		
 		public int Rows
 		{
-			get { return m_Rows; }
-			set { m_Rows = value; }
+			get { return ViewState["Rows"] == null ? m_Rows : (int)ViewState["Rows"]; }
+			set { ViewState["Rows"] = value; }
 		}
 
 		public int Columns
 		{
-			get { return m_Columns; }
-			set { m_Columns = value; }
+			get { return ViewState["Columns"] == null ? m_Columns : (int)ViewState["Columns"]; }
+			set { ViewState["Columns"] = value; }
 		}
 
 		public event TableCellClickedHandler TableCellClicked

@@ -19,9 +19,9 @@ Public Class TableWebControlCtrlVB
         output.AddAttribute("Border", "2")
         output.RenderBeginTag("Table")
 
-        For R = 1 To m_Rows
+        For R = 1 To Rows
             output.RenderBeginTag("TR")
-            For C = 1 To m_Columns
+            For C = 1 To Columns
                 'Make our little "payload" with information regarding which
                 'cell we clicked.
                 EventText = "R" & R.ToString & "C" & C.ToString
@@ -43,25 +43,27 @@ Public Class TableWebControlCtrlVB
     End Sub
 
     ''' <summary>
-    ''' This is not kept in ViewState, so it goes back to 3 on each request unless it is set again.
+    ''' 3 until it is set; once set, it is kept in ViewState across post backs.
     ''' </summary>
     Dim m_Rows As Integer = 3
     Property Rows() As Integer
         Get
-            Return m_Rows
+            If ViewState("Rows") Is Nothing Then Return m_Rows
+            Return ViewState("Rows")
         End Get
         Set(ByVal Value As Integer)
-            m_Rows = Value
+            ViewState("Rows") = Value
         End Set
     End Property
 
     Dim m_Columns As Integer = 3
     Property Columns() As Integer
         Get
-            Return m_Columns
+            If ViewState("Columns") Is Nothing Then Return m_Columns
+            Return ViewState("Columns")
         End Get
         Set(ByVal Value As Integer)
-            m_Columns = Value
+            ViewState("Columns") = Value
         End Set
     End Property
 

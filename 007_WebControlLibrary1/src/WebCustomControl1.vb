@@ -11,7 +11,7 @@ Public Class WebCustomControl1
     Public Event TableCellClicked(ByVal Row As Integer, ByVal Column As Integer)
     Public Click As EventHandler
 
-    'Internal fields to store the properties' values
+    'Internal fields with the properties' values until they are set; once set, they are kept in view state
     Dim m_Rows As Integer
     Dim m_Columns As Integer
 
@@ -22,11 +22,10 @@ Public Class WebCustomControl1
         SelectedColumn = CInt(ViewState("SelectedColumn"))
         output.AddAttribute("Border", "2")
         output.RenderBeginTag("Table")
-        ' Rows and Columns are kept only in fields, so with zero or less nothing but an empty
-        ' table renders.
-        For intRow = 1 To m_Rows
+        ' With zero or less Rows or Columns nothing but an empty table renders.
+        For intRow = 1 To Rows
             output.RenderBeginTag("TR")
-            For intColumn = 1 To m_Columns
+            For intColumn = 1 To Columns
                 ' This must keep the format that RaisePostBackEvent parses.
                 strPostbackEvent = "R" & intRow.ToString & "C" & intColumn.ToString
                 output.AddAttribute("onClick", Page.GetPostBackEventReference(Me, strPostbackEvent))
@@ -47,20 +46,22 @@ Public Class WebCustomControl1
 
     Public Property Rows() As Integer
         Get
-            Return m_Rows
+            If ViewState("Rows") Is Nothing Then Return m_Rows
+            Return CInt(ViewState("Rows"))
         End Get
         Set(ByVal Value As Integer)
-            m_Rows = Value
+            ViewState("Rows") = Value
         End Set
     End Property
 
     <Bindable(True)> _
     Public Property Columns() As Integer
         Get
-            Return m_Columns
+            If ViewState("Columns") Is Nothing Then Return m_Columns
+            Return CInt(ViewState("Columns"))
         End Get
         Set(ByVal Value As Integer)
-            m_Columns = Value
+            ViewState("Columns") = Value
         End Set
     End Property
 

@@ -29,6 +29,8 @@ public class ControlTests
 
         Assert.Equal("12,3", clicked);
         Assert.Equal(new[] { "R12C3" }, Html.GreenCells(Html.Render(table)));
+        // Rows and Columns set on the first load stay after a post back.
+        Assert.Equal(20, Regex.Matches(Html.Render(Html.PostedBack<TableWebControlCtrlCS>(t => { t.Rows = 4; t.Columns = 5; })), "<td").Count);
     }
 
     // Through the example page that ./test.sh serves at EXAMPLES_URL: the control needs a real request.

@@ -1,4 +1,6 @@
+using System;
 using System.IO;
+using System.Reflection;
 using System.Linq;
 using System.Text.RegularExpressions;
 using System.Web.UI;
@@ -12,6 +14,18 @@ static class Html
         var writer = new StringWriter();
         control.RenderControl(new HtmlTextWriter(writer));
         return writer.ToString();
+    }
+
+    // Sets a new control up once its view state is tracked, as Page_Load does, and returns another
+    // control that has loaded the view state it saved, as on the post back that follows.
+    public static T PostedBack<T>(Action<T> setUp) where T : Control, new()
+    {
+        const BindingFlags flags = BindingFlags.Instance | BindingFlags.NonPublic;
+        T first = new T(), posted = new T();
+        typeof(Control).GetMethod("TrackViewState", flags).Invoke(first, null);
+        setUp(first);
+        typeof(Control).GetMethod("LoadViewState", flags).Invoke(posted, new[] { typeof(Control).GetMethod("SaveViewState", flags).Invoke(first, null) });
+        return posted;
     }
 
     // The texts of the cells that render green.

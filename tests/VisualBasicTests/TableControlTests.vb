@@ -11,6 +11,12 @@ Public Class TableControlTests
 
         Assert.Equal("12,3", clicked)
         Assert.Equal({"R12C3"}, GreenCells(Render(table)))
+        ' Rows and Columns set on the first load stay after a post back.
+        Dim posted = PostedBack(Of TableWebControlCtrlVB.TableWebControlCtrlVB)(Sub(t)
+                                                t.Rows = 4
+                                                t.Columns = 5
+                                            End Sub)
+        Assert.Equal(20, Regex.Matches(Render(posted), "<td").Count)
     End Sub
 
     <Fact>
@@ -28,5 +34,11 @@ Public Class TableControlTests
         Dim html = Render(table)
         Assert.Equal(36, Regex.Matches(html, "<td").Count)
         Assert.Equal({"R12C3"}, GreenCells(html))
+        ' Rows and Columns set on the first load stay after a post back.
+        Dim posted = PostedBack(Of WebControlLibrary1.WebCustomControl1)(Sub(t)
+                                                t.Rows = 4
+                                                t.Columns = 5
+                                            End Sub)
+        Assert.Equal(20, Regex.Matches(Render(posted), "<td").Count)
     End Sub
 End Class
