@@ -69,16 +69,13 @@ Public Class TableWebControlCtrlVB
 
     Public Sub RaisePostBackEvent(ByVal eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
         Dim CPosition As Integer = eventArgument.IndexOf("C")
-        ' For "R2C3", CPosition is 2, so RowNumber gets "3" (the column) and ColumnNumber gets "2"
-        ' (the row). The arguments below are passed in swapped order, so the event still gets row
-        ' 2, column 3.
-        Dim RowNumber As Integer = eventArgument.Substring(CPosition + 1)
-        Dim ColumnNumber As Integer = eventArgument.Substring(1, CPosition - 1)
+        Dim ColumnNumber As Integer = eventArgument.Substring(CPosition + 1)
+        Dim RowNumber As Integer = eventArgument.Substring(1, CPosition - 1)
 
         'Now we raise an event
-        RaiseEvent TableCellClicked(ColumnNumber, RowNumber)
-        ViewState("SelectedRow") = ColumnNumber
-        ViewState("SelectedColumn") = RowNumber
+        RaiseEvent TableCellClicked(RowNumber, ColumnNumber)
+        ViewState("SelectedRow") = RowNumber
+        ViewState("SelectedColumn") = ColumnNumber
     End Sub
 
     Public Sub New()
