@@ -66,14 +66,14 @@ Public Class WebCustomControl1
     End Property
 
     Public Sub RaisePostBackEvent(ByVal eventArgument As String) Implements System.Web.UI.IPostBackEventHandler.RaisePostBackEvent
-        Dim intC, CoordinateColumn, CoordinatRow As Integer
+        Dim intC, CoordinateColumn, CoordinateRow As Integer
         intC = eventArgument.IndexOf("C")
         CoordinateColumn = CInt(eventArgument.Substring(intC + 1))
         ' The argument has the form "R{row}C{column}" from Render. For "R12C3", IndexOf("C")
         ' is 3, so the row is Substring(1, 2) = "12" and the column is Substring(4) = "3".
-        CoordinatRow = CInt(eventArgument.Substring(1, intC - 1))
-        RaiseEvent TableCellClicked(CoordinatRow, CoordinateColumn)
-        ViewState("SelectedRow") = CoordinatRow
+        CoordinateRow = CInt(eventArgument.Substring(1, intC - 1))
+        RaiseEvent TableCellClicked(CoordinateRow, CoordinateColumn)
+        ViewState("SelectedRow") = CoordinateRow
         ViewState("SelectedColumn") = CoordinateColumn
     End Sub
 
