@@ -29,10 +29,9 @@ namespace SimplestWebControlVB
 
         protected override void Render(HtmlTextWriter output)
         {
-            SimplestWebControlVB d = this;
             output.AddStyleAttribute("color", this.ForeColor.ToKnownColor().ToString());
             output.RenderBeginTag("span");
-            output.Write(d.Text);
+            output.Write(Text);
             output.RenderEndTag();
         }
     }
