@@ -28,7 +28,7 @@ Public Class WebForm1
     ''' </summary>
     Protected WithEvents TableWebControlCtrlVB1 As TableWebControlCtrlVB.TableWebControlCtrlVB
 
-    Private Sub WebCustomControl11_TableCellClicked(ByVal Row As Integer, ByVal Column As Integer) Handles TableWebControlCtrlVB1.TableCellClicked
+    Private Sub TableWebControlCtrlVB1_TableCellClicked(ByVal Row As Integer, ByVal Column As Integer) Handles TableWebControlCtrlVB1.TableCellClicked
         ' Overwritten on each click, so only the latest cell shows.
         Label1.Text = "User clicked table cell, row " + Row.ToString + ", column " + Column.ToString
     End Sub

@@ -11,7 +11,7 @@ namespace ScriptingControlCtrlVB
 	{
 		public ScriptingControlCtrlVB()
 		{
-			this.Load += new System.EventHandler(this.WebCustomControl1_Load);
+			this.Load += new System.EventHandler(this.ScriptingControlCtrlVB_Load);
 		}
  
 		protected override void Render(HtmlTextWriter output)
@@ -32,7 +32,7 @@ namespace ScriptingControlCtrlVB
 		}
  
 		// register client script objects
-		private void WebCustomControl1_Load(object sender, System.EventArgs e)
+		private void ScriptingControlCtrlVB_Load(object sender, System.EventArgs e)
 		{
 			// register STANDARD client script object.
 			// it creates dialog window immediately
