@@ -43,7 +43,7 @@ Partial Public Class [Global]
     End Sub
 
     Sub Application_AuthenticateRequest(ByVal sender As Object, ByVal e As EventArgs)
-        ' Fires upon attempting to authenticate the use
+        ' Fires upon attempting to authenticate the user
     End Sub
 
     Sub Application_Error(ByVal sender As Object, ByVal e As EventArgs)
